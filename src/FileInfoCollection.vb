@@ -254,7 +254,7 @@ Public Class FileInfoCollection
 
     ' Wrapper for IList.Add()
     Private Function IList_Add(ByVal value As Object) As Integer Implements System.Collections.IList.Add
-        Call List.Add(value)
+        Return List.Add(value)
     End Function
 
     ' Wrapper for IList.Contains()

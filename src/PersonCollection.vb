@@ -128,7 +128,7 @@ Public Class PersonCollection
 
     ' Wrapper for IList.Add()
     Private Function IList_Add(ByVal value As Object) As Integer Implements System.Collections.IList.Add
-        Call List.Add(value)
+        Return List.Add(value)
     End Function
 
     ' Wrapper for IList.Contains()
