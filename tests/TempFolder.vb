@@ -18,13 +18,11 @@ Public MustInherit Class TempFolder
         Return fullName
     End Function
 
-    Protected Function MakePicture(ByVal name As String, ByVal width As Integer, ByVal height As Integer) As String
-        Dim fullName As String = MakeFile(name)
+    Protected Sub MakePicture(ByVal name As String, ByVal width As Integer, ByVal height As Integer)
         Using picture As New Bitmap(width, height)
-            picture.Save(fullName, Imaging.ImageFormat.Png)
+            picture.Save(MakeFile(name), Imaging.ImageFormat.Png)
         End Using
-        Return fullName
-    End Function
+    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(Folder, True)
