@@ -19,10 +19,14 @@ Public Class BoundPictureBox
         End Get
         Set(ByVal Value As String)
             If m_ImageFile <> Value Then
+                ' The path is stored after loading, so if loading throws for a missing or
+                ' unreadable file, ImageFile still reports the picture that is shown.
+                If String.IsNullOrEmpty(Value) Then
+                    Image = Nothing
+                Else
+                    Image = Bitmap.FromFile(Value)
+                End If
                 m_ImageFile = Value
-                ' The path is stored before loading, so if loading throws for a missing or
-                ' unreadable file, ImageFile already reports the new path.
-                Image = Bitmap.FromFile(m_ImageFile)
             End If
         End Set
     End Property

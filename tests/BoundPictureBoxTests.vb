@@ -16,15 +16,20 @@ Public Class BoundPictureBoxTests
             Assert.Equal(New Size(10, 12), box.Image.Size)
             form.BindingContext(files).Position = 1
             Assert.Equal(New Size(30, 20), box.Image.Size)
+            box.ImageFile = ""
+            Assert.Null(box.Image)
         End Using
     End Sub
 
     <Fact>
-    Public Sub AMissingFileThrowsWhileImageFileReportsTheNewPath()
+    Public Sub AMissingFileThrowsAndImageFileKeepsTheShownPath()
+        MakePicture("small.png", 10, 12)
+        Dim shown As String = Path.Combine(Folder, "small.png")
         Dim missing As String = Path.Combine(Folder, "missing.png")
         Using box As New BoundPictureBox()
+            box.ImageFile = shown
             Assert.Throws(Of FileNotFoundException)(Sub() box.ImageFile = missing)
-            Assert.Equal(missing, box.ImageFile)
+            Assert.Equal(shown, box.ImageFile)
         End Using
     End Sub
 
