@@ -19,6 +19,7 @@ Public Class BoundPictureBox
         End Get
         Set(ByVal Value As String)
             If m_ImageFile <> Value Then
+                Dim oldImage As Image = Image
                 ' The path is stored after loading, so if loading throws for a missing or
                 ' unreadable file, ImageFile still reports the picture that is shown.
                 If String.IsNullOrEmpty(Value) Then
@@ -27,6 +28,8 @@ Public Class BoundPictureBox
                     Image = Bitmap.FromFile(Value)
                 End If
                 m_ImageFile = Value
+                ' The replaced picture is released, so its file is no longer locked.
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
         End Set
     End Property
