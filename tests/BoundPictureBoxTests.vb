@@ -3,7 +3,7 @@ Public Class BoundPictureBoxTests
 
     <Fact>
     Public Sub ThePictureFollowsTheCurrentFileOfABoundCollection()
-        MakePicture("small.png", 10, 12)
+        Dim small As String = MakePicture("small.png", 10, 12)
         MakePicture("big.png", 30, 20)
         Dim files As New FileInfoCollection()
         files.Pattern = "small.png|big.png"
@@ -12,7 +12,7 @@ Public Class BoundPictureBoxTests
             form.Controls.Add(box)
             box.DataBindings.Add("ImageFile", files, "FullName")
             form.Show()
-            Assert.Equal(Path.Combine(Folder, "small.png"), box.ImageFile)
+            Assert.Equal(small, box.ImageFile)
             Assert.Equal(New Size(10, 12), box.Image.Size)
             form.BindingContext(files).Position = 1
             Assert.Equal(New Size(30, 20), box.Image.Size)
@@ -23,8 +23,7 @@ Public Class BoundPictureBoxTests
 
     <Fact>
     Public Sub AMissingFileThrowsAndImageFileKeepsTheShownPath()
-        MakePicture("small.png", 10, 12)
-        Dim shown As String = Path.Combine(Folder, "small.png")
+        Dim shown As String = MakePicture("small.png", 10, 12)
         Dim missing As String = Path.Combine(Folder, "missing.png")
         Using box As New BoundPictureBox()
             box.ImageFile = shown

@@ -18,11 +18,13 @@ Public MustInherit Class TempFolder
         Return fullName
     End Function
 
-    Protected Sub MakePicture(ByVal name As String, ByVal width As Integer, ByVal height As Integer)
+    Protected Function MakePicture(ByVal name As String, ByVal width As Integer, ByVal height As Integer) As String
+        Dim fullName As String = MakeFile(name)
         Using picture As New Bitmap(width, height)
-            picture.Save(MakeFile(name), Imaging.ImageFormat.Png)
+            picture.Save(fullName, Imaging.ImageFormat.Png)
         End Using
-    End Sub
+        Return fullName
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(Folder, True)
